@@ -1,5 +1,3 @@
-Imports System.IO.Compression
-
 Public Class DBDeployTests
   Inherits ProgramTests
 

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ' The programs' forms share Environment.ExitCode and the registry, so the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
