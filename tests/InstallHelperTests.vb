@@ -25,8 +25,14 @@ Public Class InstallHelperTests
 
   <Fact>
   Public Sub WithoutArgumentsInstallsAMissingInstance()
+    ' From a folder whose path holds a space, as the usual program files folder does.
+    Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "Program Files")
+    Directory.CreateDirectory(Folder)
+    For Each Name As String In {"InstallHelper.exe", "SQL2022-SSEI-Expr.exe", "SQLConfig.ini"}
+      File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Name), Path.Combine(Folder, Name))
+    Next
     RegisterInstance(Nothing)
-    Assert.Equal(0, RunProgram("InstallHelper.exe"))
+    Assert.Equal(0, RunProgram(Path.Combine(Folder, "InstallHelper.exe")))
     Assert.Equal("MSSQL16.SQLEXPRESS", RegisteredInstance())
   End Sub
 

@@ -23,15 +23,16 @@ Public Class MainForm
     ' A relative package name resolves against the executable's folder; an absolute path replaces
     ' it.
     Dim FN As String = Path.Combine(Folder, DacPakFile)
-    Dim DacPack As DacPackage = DacPackage.Load(FN)
+    Using DacPack As DacPackage = DacPackage.Load(FN)
 
-    Dim DacOptions As DacDeployOptions = New DacDeployOptions()
+      Dim DacOptions As DacDeployOptions = New DacDeployOptions()
 
-    DacOptions.CreateNewDatabase = False
-    Log("Deploy" & vbCrLf)
+      DacOptions.CreateNewDatabase = False
+      Log("Deploy" & vbCrLf)
 
-    ' True permits upgrading an existing CATOrganizer database.
-    DacSvcs.Deploy(DacPack, "CATOrganizer", True, DacOptions, Nothing)
+      ' True permits upgrading an existing CATOrganizer database.
+      DacSvcs.Deploy(DacPack, "CATOrganizer", True, DacOptions, Nothing)
+    End Using
   End Sub
 
   Public Sub DacServiceMessage(sender As Object, e As DacMessageEventArgs) Handles DacSvcs.Message

@@ -50,12 +50,13 @@ Public Class MainForm
 
     Try
 
-      Dim RunProcess As New Process()
-      RunProcess.StartInfo.FileName = RunTextBox.Text
-      RunProcess.StartInfo.Arguments = RunParametersTextBox.Text
-      RunProcess.Start()
-      RunProcess.WaitForExit()
-      Return RunProcess.ExitCode
+      Using RunProcess As New Process()
+        RunProcess.StartInfo.FileName = RunTextBox.Text
+        RunProcess.StartInfo.Arguments = RunParametersTextBox.Text
+        RunProcess.Start()
+        RunProcess.WaitForExit()
+        Return RunProcess.ExitCode
+      End Using
 
     Catch ex As Exception
 
@@ -103,7 +104,7 @@ Public Class MainForm
       Me.Visible = False
       RunTextBox.Text = Path.Combine(Path.GetDirectoryName(CommandLineTextBox.Text), "SQL2022-SSEI-Expr.exe")
       RunParametersTextBox.Text = "/QUIET /IACCEPTSQLSERVERLICENSETERMS /CONFIGURATIONFILE="
-      RunParametersTextBox.Text += Path.Combine(Path.GetDirectoryName(CommandLineTextBox.Text), "SQLConfig.ini")
+      RunParametersTextBox.Text += """" + Path.Combine(Path.GetDirectoryName(CommandLineTextBox.Text), "SQLConfig.ini") + """"
 
       'Delay before running.
       RunTimer.Enabled = True

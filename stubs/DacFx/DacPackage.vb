@@ -2,6 +2,7 @@
 ' the SQL Server instance it deploys to. A package is a .dacpac zip; its objects are the Element
 ' entries with a Name directly under Model in its model.xml.
 Public Class DacPackage
+  Implements IDisposable
 
   Friend ReadOnly Elements As New List(Of XElement)
 
@@ -19,6 +20,10 @@ Public Class DacPackage
     End Using
     Return Package
   End Function
+
+  ' Load reads the whole model and closes the file, so there is nothing left to release.
+  Public Sub Dispose() Implements IDisposable.Dispose
+  End Sub
 
 End Class
 
