@@ -37,7 +37,8 @@ Module TestSupport
     End Using
   End Sub
 
-  ' Starts a built program beside the tests as a user does, and returns its exit code.
+  ' Starts a built program, by its name beside the tests or by a full path, as a user does, and
+  ' returns its exit code.
   Function RunProgram(Exe As String, Optional Argument As String = "") As Integer
     Dim StartInfo As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Exe) & """ " & Argument) With {.UseShellExecute = False}
     Using Program As Process = Process.Start(StartInfo)
