@@ -39,7 +39,7 @@ Public Class MainForm
     Log("Message: " & e.Message.Message & vbCrLf)
   End Sub
 
-  Public Sub DacCerviceProgress(sender As Object, e As DacProgressEventArgs) Handles DacSvcs.ProgressChanged
+  Public Sub DacServiceProgress(sender As Object, e As DacProgressEventArgs) Handles DacSvcs.ProgressChanged
     Log("Progress: " & e.Message & vbCrLf)
   End Sub
 
@@ -50,9 +50,7 @@ Public Class MainForm
         Return False
       End If
 
-      Dim ValueNames() As String = RegKey.GetValueNames
-
-      For Each ValueName As String In ValueNames
+      For Each ValueName As String In RegKey.GetValueNames
         If StrComp(InstanceName, ValueName) = 0 Then
           Return True
         End If
