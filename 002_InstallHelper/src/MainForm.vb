@@ -21,7 +21,7 @@ Public Class MainForm
     Dim ARGS = Environment.GetCommandLineArgs()
     ' Index 0 is this executable's own path.
     If ARGS.Length > 1 Then
-      GetRun = Environment.GetCommandLineArgs()(1)
+      GetRun = ARGS(1)
     End If
 
   End Function
@@ -72,8 +72,7 @@ Public Class MainForm
   Private Function InstanceExists(InstanceName As String) As Boolean
     Using key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Microsoft SQL Server\Instance Names\SQL")
       If key Is Nothing Then Return False
-      Dim Values As String() = key.GetValueNames()
-      For Each ValueName As String In Values
+      For Each ValueName As String In key.GetValueNames()
         If StrComp(InstanceName, ValueName) = 0 Then Return True
       Next
     End Using
